@@ -24,7 +24,7 @@ Public Class App
             Configuration = New AppConfig()
             Configuration.Initialize()
 
-            AppLogger.LogMsgUncond(LogLevel.Error, "The persisted configuration settings file was overwritten by default settings.  The persisted file name is: {0} Exception: {1}", ex)
+            AppLogger.LogMsgUncond(LogLevel.Error, "The persisted configuration settings file was overwritten by default settings.  The persisted file name is: {0} Exception: {1}", renamedFilePath, ex)
         End Try
     End Sub
 

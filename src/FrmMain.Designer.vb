@@ -137,7 +137,7 @@ Partial Class FrmMain
         Me.lblTypeValue.Name = "lblTypeValue"
         Me.lblTypeValue.Size = New System.Drawing.Size(115, 26)
         Me.lblTypeValue.TabIndex = 91
-        Me.lblTypeValue.Tag = "SEQ: {0}"
+        Me.lblTypeValue.Tag = "TYPE: {0}"
         Me.lblTypeValue.Text = "TYPE: {0}"
         Me.lblTypeValue.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -149,7 +149,7 @@ Partial Class FrmMain
         Me.lblEPCValue.Name = "lblEPCValue"
         Me.lblEPCValue.Size = New System.Drawing.Size(335, 26)
         Me.lblEPCValue.TabIndex = 92
-        Me.lblEPCValue.Tag = "SEQ: {0}"
+        Me.lblEPCValue.Tag = "EPC: {0}"
         Me.lblEPCValue.Text = "EPC: {0}"
         Me.lblEPCValue.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '

@@ -76,7 +76,7 @@ Public Class FrmMain
         ' RescanResetTmr is in seconds and is passed as milliseconds; for example, 3 becomes 3000.
         mTagMgrs = New TagManager(0, App.Configuration.RescanResetTmr * 1000, 15000, 7500)
 
-        mMinToSysTrayMgr = New MinToSysTrayMgr(Me, True)
+        mMinToSysTrayMgr = New MinToSysTrayMgr(Me, App.Configuration.MinimizeToSysTray)
         RestoreWindowState()
         chkMinimizeToSysTray.Checked = mMinToSysTrayMgr IsNot Nothing AndAlso mMinToSysTrayMgr.Enabled
 
