@@ -38,6 +38,7 @@ Namespace NorthernApex.RFID.ThingMagic
         Private mThread As Thread
         Private mStopping As Boolean
         Private mConnected As Boolean
+        Private mConnectionReported As Boolean
         Private mReadRequested As Boolean
         Private mReading As Boolean
         Private mReadDeadline As Date
@@ -95,8 +96,9 @@ Namespace NorthernApex.RFID.ThingMagic
                 Dim connected = Not String.IsNullOrEmpty(fieldFile) AndAlso File.Exists(fieldFile)
                 If mStopping Then Exit Do
 
-                If connected <> mConnected Then
+                If connected <> mConnected OrElse Not mConnectionReported Then
                     mConnected = connected
+                    mConnectionReported = True
                     RaiseEvent ConnectionStatusChanged(connected)
                     RaiseEvent StatusChange(Me, If(connected, CtrlState.Connecting, CtrlState.Disconnected))
                     If connected Then RaiseEvent StatusChange(Me, CtrlState.Idle)
