@@ -34,7 +34,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Start_RestoresSavedWindowAndLogsDebugWhenVerbose()
+    Public Sub Start_RestoresTheSavedWindowAndLogsDebugWhenVerbose()
         App.Configuration.Bounds = New Rectangle(40, 50, 700, 150)
         App.Configuration.VerboseLoggingEnabled = True
         Dim log = New FileLogger(LogLevel.Debug).FilePath
@@ -42,9 +42,9 @@ Public Class MainFormTests
 
         WithMain(
             Sub(form)
-
                 Assert.Equal("Syritec Keyboard Wedge Tag Check v1.0.4", form.Text)
                 Assert.Equal(New Rectangle(40, 50, 700, 150), form.Bounds)
+                Assert.False(CType(form.Controls("chkMinimizeToSysTray"), CheckBox).Checked)
                 Assert.True(WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("Debug: Reader IsConnected: True")))
             End Sub)
     End Sub
@@ -55,7 +55,6 @@ Public Class MainFormTests
 
         WithMain(
             Sub(form)
-
                 Assert.Equal("MXE00077", Saved().SerialNumber)
                 Assert.Equal("MXE00077", CType(Member(form, "mReader"), MXeControl).SerialNumber)
             End Sub)
