@@ -113,13 +113,14 @@ Public Class MainFormTests
     Public Sub Scanning_TypesEachNewCardAndShowsIt()
         WithMain(
             Sub(form)
-                ' The keys reach the active window as these characters.
+                ' The active window, with a text box that takes tabs; the keys reach it as these characters.
                 Dim typed As New Text.StringBuilder
                 Dim target = Open(Of Form)()
+                target.Controls.Add(New TextBox With {.Multiline = True, .AcceptsTab = True})
                 target.KeyPreview = True
                 AddHandler target.KeyPress, Sub(sender, e) typed.Append(e.KeyChar)
                 target.Activate()
-                Assert.True(WaitFor(Function() form.Controls("lblReaderState").Text = "Reader State: Reading Tag"))
+                Assert.True(WaitFor(Function() Form.ActiveForm Is target AndAlso form.Controls("lblReaderState").Text = "Reader State: Reading Tag"))
 
                 SetField(Card42)
                 Assert.True(WaitFor(Function() form.Controls("lblEPCValue").Text = "EPC: " & Card42))
