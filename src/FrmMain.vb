@@ -170,8 +170,8 @@ Public Class FrmMain
 
         Try
             ' Set before the password prompt so that tags read while either dialog is open are not
-            ' typed. CheckPasswordEntry clears it on a wrong password or a cancel, and the Using
-            ' block clears it after the options dialog.
+            ' typed. CheckPasswordEntry clears it on a wrong password or a cancel, the Using
+            ' block clears it after the options dialog, and the Catch block after an exception.
             mShiftKeyPressed = True
             Dim enc As String = App.Configuration.InstalledResourceCode            ' Encrypted password
             Dim pass As Boolean
@@ -203,6 +203,8 @@ Public Class FrmMain
 
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Error, "EXCEPTION: {0}", ex)
+            mShiftKeyPressed = False
+            ChangeState(RunState.ScanRFID)
         End Try
     End Sub
 #End Region
@@ -282,8 +284,8 @@ Public Class FrmMain
 
     ''' <summary>
     ''' Returns True only when the hash of the entered password equals the stored value. On a wrong
-    ''' password or a cancel, it resumes scanning itself. Cancelled is set only when the dialog is
-    ''' dismissed, and an exception leaves the result False.
+    ''' password, a cancel or an exception, it resumes scanning itself. Cancelled is set only when
+    ''' the dialog is dismissed, and an exception leaves the result False.
     ''' </summary>
     Protected Function CheckPasswordEntry(ByVal EncryptedValidPassword As String, Optional ByRef Cancelled As Boolean = False) As Boolean
 
@@ -307,6 +309,8 @@ Public Class FrmMain
             End Using
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Error, "EXCEPTION checking access password: {0}", ex)
+            mShiftKeyPressed = False
+            ChangeState(RunState.ScanRFID)
         End Try
     End Function
 

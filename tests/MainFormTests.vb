@@ -185,6 +185,19 @@ Public Class MainFormTests
                 End Using
 
                 Assert.Equal(7, Saved().RescanResetTmr)
+
+                ' A saved power the dialog can't show makes it fail to open; scanning goes on.
+                App.Configuration.Ant1TxPower_dBm = 45
+                Using New DialogAnswerer(
+                    Sub(dialog)
+                        dialog.Controls("txtPassword").Text = "secret"
+                        dialog.AcceptButton.PerformClick()
+                    End Sub)
+                    options.PerformClick()
+                End Using
+
+                SetField(Card42)
+                Assert.True(WaitFor(Function() form.Controls("lblSeqValue").Text = "SEQ: 42"))
             End Sub)
     End Sub
 

@@ -54,26 +54,33 @@ Public Class RuleTests
     <Fact>
     Public Sub UnreadableSettings_AreSetAsideAndReplacedByDefaults()
         Dim configFile = CType(App.Configuration.Provider, Westwind.Utilities.Configuration.ConfigurationFileConfigurationProvider(Of AppConfig)).ConfigurationFile
-        Dim setAside = String.Format("{0}.{1}.old", configFile, Now.ToString("MM-dd-yyyy"))
+        Dim folder = Path.GetDirectoryName(configFile)
         Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SyritecKeyboardWedgeTagCheck.exe")
         Dim log = Path.ChangeExtension(exe, ".log")
-        File.Delete(setAside)
-        File.Delete(log)
-        App.Configuration.SetDefaults()
-        App.Configuration.Write()
-        File.WriteAllText(configFile, File.ReadAllText(configFile).Replace("key=""Bounds"" value=""0, 0, 0, 0""", "key=""Bounds"" value=""zz"""))
-        Assert.Contains("""zz""", File.ReadAllText(configFile))
+        For Each setAside In Directory.GetFiles(folder, "Config.settings.*.old")
+            File.Delete(setAside)
+        Next
 
-        Dim start As New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False}
-        start.EnvironmentVariables("MXE_FIELD_FILE") = FieldFile
-        Using program = Process.Start(start)
-            Dim logged = WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("overwritten by default settings"), 20000)
-            program.Kill()
-            Assert.True(logged)
-        End Using
+        ' The second time on the same day, the file is set aside beside the first one.
+        For run = 1 To 2
+            File.Delete(log)
+            App.Configuration.SetDefaults()
+            App.Configuration.Write()
+            File.WriteAllText(configFile, File.ReadAllText(configFile).Replace("key=""Bounds"" value=""0, 0, 0, 0""", "key=""Bounds"" value=""zz"""))
+            Assert.Contains("""zz""", File.ReadAllText(configFile))
 
-        Assert.Contains("""zz""", File.ReadAllText(setAside))
-        Assert.Contains(setAside, File.ReadAllText(log))
-        Assert.True(Saved().Bounds.IsEmpty)
+            Dim start As New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False}
+            start.EnvironmentVariables("MXE_FIELD_FILE") = FieldFile
+            Using program = Process.Start(start)
+                Dim logged = WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("overwritten by default settings"), 20000)
+                program.Kill()
+                Assert.True(logged)
+            End Using
+
+            Dim setAsides = Directory.GetFiles(folder, "Config.settings.*.old")
+            Assert.Equal(run, setAsides.Length)
+            Assert.Contains("""zz""", File.ReadAllText(setAsides.Single(Function(f) File.ReadAllText(log).Contains(f))))
+            Assert.True(Saved().Bounds.IsEmpty)
+        Next
     End Sub
 End Class
