@@ -18,7 +18,7 @@ Public Class App
             Dim currPath As String = CType(Configuration.Provider, Westwind.Utilities.Configuration.ConfigurationFileConfigurationProvider(Of AppConfig)).ConfigurationFile
 
             Dim renamedFilePath As String =
-                IO.Path.Combine(IO.Path.GetDirectoryName(currPath), String.Format("{0}.{1}.old", "Config.settings", Now.ToString("MM-dd-yyyy.HH-mm-ss")))
+                IO.Path.Combine(IO.Path.GetDirectoryName(currPath), String.Format("{0}.{1}.old", "Config.settings", Now.ToString("MM-dd-yyyy.HH-mm-ss-fff")))
             System.IO.File.Move(currPath, renamedFilePath)
 
             Configuration = New AppConfig()
