@@ -30,7 +30,7 @@ Public Class FrmMain
 
     Private mRunState As RunState = RunState.Startup
 
-    Private mShiftKeyPressed As Boolean = False
+    Private mOptionsDialogOpen As Boolean = False
     Private mMinimizeToSysTray As Boolean = False
 
 #Region "Form Properties"
@@ -172,7 +172,7 @@ Public Class FrmMain
             ' Set before the password prompt so that tags read while either dialog is open are not
             ' typed. CheckPasswordEntry clears it on a wrong password or a cancel, the Using
             ' block clears it after the options dialog, and the Catch block after an exception.
-            mShiftKeyPressed = True
+            mOptionsDialogOpen = True
             Dim enc As String = App.Configuration.InstalledResourceCode            ' Encrypted password
             Dim pass As Boolean
             pass = CheckPasswordEntry(enc)
@@ -191,7 +191,7 @@ Public Class FrmMain
                 ' Update the reader if the Tx Power was changed by the user
                 If previousTxPower <> App.Configuration.Ant1TxPower_dBm Then mReader.TxPower = App.Configuration.Ant1TxPower_dBm
 
-                mShiftKeyPressed = False
+                mOptionsDialogOpen = False
 
                 ChangeState(RunState.ScanRFID)
 
@@ -203,7 +203,7 @@ Public Class FrmMain
 
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Error, "EXCEPTION: {0}", ex)
-            mShiftKeyPressed = False
+            mOptionsDialogOpen = False
             ChangeState(RunState.ScanRFID)
         End Try
     End Sub
@@ -298,18 +298,18 @@ Public Class FrmMain
                         CheckPasswordEntry = True
                     Else
                         MessageBox.Show("Invalid Password", "Invalid Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        mShiftKeyPressed = False
+                        mOptionsDialogOpen = False
                         ChangeState(RunState.ScanRFID)
                     End If
                 Else
                     Cancelled = True
-                    mShiftKeyPressed = False
+                    mOptionsDialogOpen = False
                     ChangeState(RunState.ScanRFID)
                 End If
             End Using
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Error, "EXCEPTION checking access password: {0}", ex)
-            mShiftKeyPressed = False
+            mOptionsDialogOpen = False
             ChangeState(RunState.ScanRFID)
         End Try
     End Function
@@ -450,7 +450,7 @@ Public Class FrmMain
 
                             ' While the password or options dialog is open, reads update nothing
                             ' and type nothing.
-                            If mShiftKeyPressed = False Then
+                            If mOptionsDialogOpen = False Then
                                 ' Chr(9) is a Tab, so the focused field advances between values.
                                 ' For example, Seq 42 and type 3 send "42", Tab, "3", Tab, then
                                 ' the EPC hex. SendKeys goes to whichever application is active.
@@ -507,7 +507,7 @@ Public Class FrmMain
                             ' On each Idle report, the state alternates. From ScanRFID it moves to
                             ' OrderLookup. From any other state it moves to ScanRFID, which starts
                             ' a new read, and leaving OrderLookup first clears the sequence label.
-                            If mShiftKeyPressed = False Then
+                            If mOptionsDialogOpen = False Then
                                 Select Case mRunState
                                     Case RunState.ScanRFID
                                         ChangeState(RunState.OrderLookup)
