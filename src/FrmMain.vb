@@ -13,7 +13,7 @@ Public Class FrmMain
     Protected HandleReaderConnectionStatusChangedWasConnected As Boolean
     Protected ReaderCtrlState As MXeControl.CtrlState = MXeControl.CtrlState.Initializing
     Protected mReaderSerialNbr As String
-    Protected Shared mTagMgrs As TagManager
+    Protected Shared mTagMgr As TagManager
 
     ''' <summary>
     ''' Only ScanRFID has an entry action, which starts a read. Leaving ScanTimeout or Fault stops
@@ -74,7 +74,7 @@ Public Class FrmMain
         getPortInfo()
 
         ' RescanResetTmr is in seconds and is passed as milliseconds; for example, 3 becomes 3000.
-        mTagMgrs = New TagManager(0, App.Configuration.RescanResetTmr * 1000, 15000, 7500)
+        mTagMgr = New TagManager(0, App.Configuration.RescanResetTmr * 1000, 15000, 7500)
 
         mMinToSysTrayMgr = New MinToSysTrayMgr(Me, App.Configuration.MinimizeToSysTray)
         RestoreWindowState()
@@ -149,8 +149,8 @@ Public Class FrmMain
             ' stop and release the reader object
             Shutdown_Reader()
 
-            ' mTagMgrs is Shared, so clearing it here affects every FrmMain instance.
-            mTagMgrs = Nothing
+            ' mTagMgr is Shared, so clearing it here affects every FrmMain instance.
+            mTagMgr = Nothing
 
             ' save window size, location and minimized to system tray setting
             SaveWindowState()
@@ -198,7 +198,7 @@ Public Class FrmMain
                 mReader.Antenna = Antennas.ANT_1
                 ' Reapplies the rescan timer in case the options dialog changed it. It uses the
                 ' same seconds-to-milliseconds scaling as FrmLoad.
-                mTagMgrs.Remove_TimeOut = (App.Configuration.RescanResetTmr * 1000)
+                mTagMgr.Remove_TimeOut = (App.Configuration.RescanResetTmr * 1000)
             End Using
 
         Catch ex As Exception
@@ -408,7 +408,7 @@ Public Class FrmMain
                             mMultipleTagsWarningShown = True
                             MessageBox.Show("There are more then one card on the scanner." & vbNewLine & "Remove all cards except for the one you want to scan.", "Multiple Cards on Scanner.", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
-                            mTagMgrs = New TagManager(0, App.Configuration.RescanResetTmr * 1000, 15000, 7500)
+                            mTagMgr = New TagManager(0, App.Configuration.RescanResetTmr * 1000, 15000, 7500)
                             mMultipleTagsWarningShown = False
 
                             Exit Sub
@@ -424,7 +424,7 @@ Public Class FrmMain
 
                         End If
 
-                        Dim ExistingTag = mTagMgrs.AddTag(rawTag.FullEPCHexString)
+                        Dim ExistingTag = mTagMgr.AddTag(rawTag.FullEPCHexString)
 
                         ' Only a 0 result from AddTag leads to typing, so a tag that AddTag
                         ' reports otherwise produces no keystrokes and no label update.

@@ -169,7 +169,7 @@ Public Class MainFormTests
                 Assert.Equal(25, Saved().Ant1TxPower_dBm)
                 Assert.Equal(7, Saved().RescanResetTmr)
                 Assert.Equal(25, CType(Member(form, "mReader"), MXeControl).TxPower)
-                Assert.Equal(7000, CType(Member(form, "mTagMgrs"), TagManager).Remove_TimeOut)
+                Assert.Equal(7000, CType(Member(form, "mTagMgr"), TagManager).Remove_TimeOut)
 
                 Using New DialogAnswerer(
                     Sub(dialog)
