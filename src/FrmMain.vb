@@ -89,20 +89,20 @@ Public Class FrmMain
     Private Sub getPortInfo()
 
         Try
-            Dim serialPortNames As List(Of DeviceInfo) = Nothing
+            Dim devices As List(Of DeviceInfo) = Nothing
 
             Dim statusCode As StatusCode = StatusCode.OK
 
-            If FTDIUSBPort.GetDeviceList(serialPortNames, statusCode) Then
+            If FTDIUSBPort.GetDeviceList(devices, statusCode) Then
 
-                For Each kvpair In serialPortNames
+                For Each device In devices
 
                     ' Only a device with this ID is taken as the reader. If several match, the
                     ' last one wins and the configuration is written once per match. If none
                     ' match, the previously saved serial number is kept.
-                    If kvpair.ID = 67348009UI Then
+                    If device.ID = 67348009UI Then
 
-                        mReaderSerialNbr = kvpair.SerialNumber
+                        mReaderSerialNbr = device.SerialNumber
 
                         App.Configuration.SerialNumber = mReaderSerialNbr
 
