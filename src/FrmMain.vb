@@ -173,9 +173,8 @@ Public Class FrmMain
             ' typed. CheckPasswordEntry clears it on a wrong password or a cancel, the Using
             ' block clears it after the options dialog, and the Catch block after an exception.
             mOptionsDialogOpen = True
-            Dim enc As String = App.Configuration.InstalledResourceCode            ' Encrypted password
             Dim pass As Boolean
-            pass = CheckPasswordEntry(enc)
+            pass = CheckPasswordEntry(App.Configuration.InstalledResourceCode)            ' Encrypted password
             If pass = False Then
                 Exit Sub
             End If
@@ -424,11 +423,9 @@ Public Class FrmMain
 
                         End If
 
-                        Dim ExistingTag = mTagMgr.AddTag(rawTag.FullEPCHexString)
-
                         ' Only a 0 result from AddTag leads to typing, so a tag that AddTag
                         ' reports otherwise produces no keystrokes and no label update.
-                        If ExistingTag = 0 Then
+                        If mTagMgr.AddTag(rawTag.FullEPCHexString) = 0 Then
 
                             ' TagID is set before the conversion, so if the conversion throws, the
                             ' catch block can still type the raw EPC on its own.
@@ -451,10 +448,10 @@ Public Class FrmMain
                             ' While the password or options dialog is open, reads update nothing
                             ' and type nothing.
                             If mOptionsDialogOpen = False Then
-                                ' Chr(9) is a Tab, so the focused field advances between values.
+                                ' vbTab moves the focused field on between values.
                                 ' For example, Seq 42 and type 3 send "42", Tab, "3", Tab, then
                                 ' the EPC hex. SendKeys goes to whichever application is active.
-                                SendKeys.Send(Seq & Chr(9) & TagType & Chr(9) & TagID)
+                                SendKeys.Send(Seq & vbTab & TagType & vbTab & TagID)
 
                                 lblSeqValue.Text = String.Format(lblSeqValue.Tag.ToString(), Seq)
                                 lblTypeValue.Text = String.Format(lblTypeValue.Tag.ToString(), TagType)

@@ -10,7 +10,7 @@ Public Class FrmOptions
         InitializeComponent()
 
         lblReader.Text = String.Format(lblReader.Tag.ToString(), reader.SerialNumber)
-        nudTxPower.Value = CDec(App.Configuration.Ant1TxPower_dBm)
+        nudTxPower.Value = App.Configuration.Ant1TxPower_dBm
         nudRescanResetTmr.Value = App.Configuration.RescanResetTmr
 
         nudTxPower.Enabled = Not isReadOnly
