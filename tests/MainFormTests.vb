@@ -1,7 +1,7 @@
 Imports NorthernApex.Logger
 Imports NorthernApex.RFID.ThingMagic
 
-''' <summary>The jobs of the main window, run through FrmMain and the stand-in reader.</summary>
+''' <summary>What the main window does, run through FrmMain and the stand-in reader.</summary>
 Public Class MainFormTests
 
     Private Const Card42 = "030000002A00000000000000000000AB"

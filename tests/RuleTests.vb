@@ -1,6 +1,6 @@
 Imports System.Threading
 
-''' <summary>The rules the jobs rest on: the rescan timer, the password check and settings recovery.</summary>
+''' <summary>The rescan timer, the password check and settings recovery, which the main window rests on.</summary>
 Public Class RuleTests
 
     <Fact>
